@@ -34,7 +34,7 @@ Public Module SerialEventLauncher
                         End If
                     Next
                 Next
-            Catch ex As Exception
+            Catch
                 ' A form or port that closed during the sweep is left for the next one.
             End Try
         Loop

@@ -12,10 +12,8 @@ Public Class Form1Tests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each connected As String In {"Disconnect Serial Port", "Disconnect Ethernet"}
-            Dim button As Button = form.Controls.Find(If(connected.EndsWith("Port"), "Serial_Connect", "btnConnect"), True)(0)
-            If button.Text = connected Then button.PerformClick()
-        Next
+        If Find(Of Button)("Serial_Connect").Text = "Disconnect Serial Port" Then Find(Of Button)("Serial_Connect").PerformClick()
+        If Find(Of Button)("btnConnect").Text = "Disconnect Ethernet" Then Find(Of Button)("btnConnect").PerformClick()
         form.Close()
         form.Dispose()
     End Sub
@@ -38,8 +36,7 @@ Public Class Form1Tests
         Find(Of TextBox)("txtPort").Text = CType(listener.LocalEndpoint, IPEndPoint).Port.ToString()
         Find(Of Button)("btnConnect").PerformClick()
         WaitFor(Function() Find(Of Label)("Label11").Text = "Connected")
-        Dim server As Socket = listener.AcceptSocket()
-        Return server
+        Return listener.AcceptSocket()
     End Function
 
     Private Shared Function ReceiveText(ByVal server As Socket, ByVal length As Integer) As String
@@ -64,7 +61,7 @@ Public Class Form1Tests
     End Sub
 
     ' The program's own serial port.
-    Private ReadOnly Property SerialPort As SerialPort
+    Private ReadOnly Property FormSerialPort As SerialPort
         Get
             Return form.GetType().GetProperty("SerialPort", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form)
         End Get
@@ -74,7 +71,7 @@ Public Class Form1Tests
     Private Sub ConnectSerialPort()
         Find(Of ComboBox)("Port").Text = "/dev/ttyS80"
         Find(Of Button)("Serial_Connect").PerformClick()
-        Assert.True(SerialPort.IsOpen)
+        Assert.True(FormSerialPort.IsOpen)
     End Sub
 
     ' The device end of the pty.
@@ -203,16 +200,16 @@ Public Class Form1Tests
         Assert.False(Find(Of CheckBox)("Flow_None").Checked)
 
         ConnectSerialPort()
-        Assert.Equal(19200, SerialPort.BaudRate)
-        Assert.Equal(8, SerialPort.DataBits)
-        Assert.Equal(Parity.Odd, SerialPort.Parity)
-        Assert.Equal(StopBits.Two, SerialPort.StopBits)
-        Assert.Equal(Handshake.RequestToSend, SerialPort.Handshake)
+        Assert.Equal(19200, FormSerialPort.BaudRate)
+        Assert.Equal(8, FormSerialPort.DataBits)
+        Assert.Equal(Parity.Odd, FormSerialPort.Parity)
+        Assert.Equal(StopBits.Two, FormSerialPort.StopBits)
+        Assert.Equal(Handshake.RequestToSend, FormSerialPort.Handshake)
         Assert.Equal("Connected", Find(Of Label)("Label12").Text)
         Assert.All(settings, Sub(name) Assert.False(Find(Of Control)(name).Enabled, name))
 
         Find(Of Button)("Serial_Connect").PerformClick()
-        Assert.False(SerialPort.IsOpen)
+        Assert.False(FormSerialPort.IsOpen)
         Assert.Equal("Not Connected", Find(Of Label)("Label12").Text)
         Assert.All(settings, Sub(name) Assert.True(Find(Of Control)(name).Enabled, name))
     End Sub
@@ -222,7 +219,7 @@ Public Class Form1Tests
         Dim Serial_Connect As Button = Find(Of Button)("Serial_Connect")
         Find(Of ComboBox)("Port").Text = ""
         ClickAndCloseMessageBox(Serial_Connect)
-        Assert.False(SerialPort.IsOpen)
+        Assert.False(FormSerialPort.IsOpen)
         Assert.Equal("Connect Serial Port", Serial_Connect.Text)
         Assert.True(Find(Of ComboBox)("Port").Enabled)
     End Sub
