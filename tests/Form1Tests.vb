@@ -6,9 +6,12 @@ Public Class Form1Tests
     Implements IDisposable
 
     Private ReadOnly form As New Form1()
+    ' The Ethernet server.
+    Private ReadOnly listener As New TcpListener(IPAddress.Loopback, 0)
 
     Public Sub New()
         form.Show()
+        listener.Start()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -16,6 +19,7 @@ Public Class Form1Tests
         If Find(Of Button)("btnConnect").Text = "Disconnect Ethernet" Then Find(Of Button)("btnConnect").PerformClick()
         form.Close()
         form.Dispose()
+        listener.Stop()
     End Sub
 
     Private Function Find(Of T As Control)(ByVal name As String) As T
@@ -31,8 +35,8 @@ Public Class Form1Tests
         Loop
     End Sub
 
-    ' Connects the form to a TcpListener on 127.0.0.1 and returns the server's end.
-    Private Function ConnectEthernet(ByVal listener As TcpListener) As Socket
+    ' Connects the form to the TcpListener on 127.0.0.1 and returns the server's end.
+    Private Function ConnectEthernet() As Socket
         Find(Of TextBox)("txtPort").Text = CType(listener.LocalEndpoint, IPEndPoint).Port.ToString()
         Find(Of Button)("btnConnect").PerformClick()
         WaitFor(Function() Find(Of Label)("Label11").Text = "Connected")
@@ -126,9 +130,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub EthernetConnectsAndDisconnects()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Using server As Socket = ConnectEthernet(listener)
+        Using server As Socket = ConnectEthernet()
             Assert.Equal("Disconnect Ethernet", Find(Of Button)("btnConnect").Text)
             Assert.True(Find(Of Button)("btnSend").Enabled)
             Assert.True(Find(Of TextBox)("txtAddress").ReadOnly)
@@ -140,13 +142,10 @@ Public Class Form1Tests
             AssertEthernetDisconnected()
             Assert.Equal("Client Disconnected", Find(Of TextBox)("TextBox1").Text)
         End Using
-        listener.Stop()
     End Sub
 
     <Fact>
     Public Sub RefusedConnectionShowsItsErrorAndStaysDisconnected()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
         Find(Of TextBox)("txtPort").Text = CType(listener.LocalEndpoint, IPEndPoint).Port.ToString()
         listener.Stop()
         ClickAndCloseMessageBox(Find(Of Button)("btnConnect"))
@@ -155,9 +154,7 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub TypedTextGoesToTheServerWithOneCrLf()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Using server As Socket = ConnectEthernet(listener)
+        Using server As Socket = ConnectEthernet()
             Dim txtSend As TextBox = Find(Of TextBox)("txtSend")
             txtSend.Text = "hello"
             Find(Of Button)("btnSend").PerformClick()
@@ -169,21 +166,17 @@ Public Class Form1Tests
             Pump()
             Assert.Equal(0, server.Available)
         End Using
-        listener.Stop()
     End Sub
 
     <Fact>
     Public Sub ServerTextIsShownAndServerCloseDisconnects()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim server As Socket = ConnectEthernet(listener)
+        Dim server As Socket = ConnectEthernet()
         Dim TextBox1 As TextBox = Find(Of TextBox)("TextBox1")
         server.Send(Encoding.ASCII.GetBytes("OK"))
         WaitFor(Function() TextBox1.Text = "OK")
         server.Close()
         WaitFor(Function() TextBox1.Text = "Server Disconnected")
         AssertEthernetDisconnected()
-        listener.Stop()
     End Sub
 
     <Fact>
@@ -226,22 +219,17 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ServerTextReachesTheDeviceWithCrLf()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Using device As FileStream = OpenDevice(), server As Socket = ConnectEthernet(listener)
+        Using device As FileStream = OpenDevice(), server As Socket = ConnectEthernet()
             ConnectSerialPort()
             server.Send(Encoding.ASCII.GetBytes("OK"))
             Assert.Equal("OK" & vbCrLf, ReadDevice(device, 4))
         End Using
-        listener.Stop()
     End Sub
 
     <Fact>
     Public Sub DeviceLinesGoToTheServerWhenComplete()
         SerialEventLauncher.StartRaising()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Using device As FileStream = OpenDevice(), server As Socket = ConnectEthernet(listener)
+        Using device As FileStream = OpenDevice(), server As Socket = ConnectEthernet()
             ConnectSerialPort()
             device.Write(Encoding.ASCII.GetBytes("AB"), 0, 2)
             device.Flush()
@@ -253,7 +241,6 @@ Public Class Form1Tests
             Pump()
             Assert.Equal(0, server.Available)
         End Using
-        listener.Stop()
     End Sub
 
 End Class
