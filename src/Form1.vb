@@ -77,19 +77,28 @@ Public Class Form1
                 TextBox1.Text = "Client Disconnected"
 
             Catch
-                ' An error occurred while closing the socket, ignore it
+                ' Shutdown fails when the connection is already gone; close the socket anyway
+                ClientSocket.Close()
+                DisconnectedUI()
             End Try
         Else
             ' Create a new socket
             ClientSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
 
-            ' Create IP address and end point objects so that we can connect
-            Dim serverIp As IPAddress = Dns.GetHostEntry(txtAddress.Text).AddressList(0)
-            ' txtPort.Text is converted implicitly, and non-numeric text throws here.
-            Dim serverEndPoint As IPEndPoint = New IPEndPoint(serverIp, txtPort.Text)
+            Try
+                ' Create IP address and end point objects so that we can connect
+                Dim serverIp As IPAddress = Array.Find(Dns.GetHostEntry(txtAddress.Text).AddressList, Function(a) a.AddressFamily = AddressFamily.InterNetwork)
+                ' txtPort.Text is converted implicitly, and non-numeric text throws here.
+                Dim serverEndPoint As IPEndPoint = New IPEndPoint(serverIp, txtPort.Text)
 
-            ' Begin asynchronously connecting to the server 
-            ClientSocket.BeginConnect(serverEndPoint, AddressOf Connected, Nothing)
+                ' Begin asynchronously connecting to the server 
+                ClientSocket.BeginConnect(serverEndPoint, AddressOf Connected, Nothing)
+            Catch ex As Exception
+                ' An unknown host, one with no IPv4 address, or a port that is not a number
+                ClientSocket.Close()
+                DisconnectedUI()
+                MessageBox.Show(ex.Message)
+            End Try
         End If
     End Sub
 
@@ -109,6 +118,7 @@ Public Class Form1
             ClientSocket.BeginReceive(recvBuffer, 0, recvBuffer.Length, SocketFlags.None, AddressOf ReceivedData, Nothing)
         Catch ex As Exception
             ' Unable to connect, let's display an error message
+            ClientSocket.Close()
             CallDisconnectedUI()
             MessageBox.Show(ex.Message)
         End Try
@@ -134,6 +144,7 @@ Public Class Form1
 
         ' Zero bytes means the server closed the connection, so no further receive is posted.
         If NumberOfBytesReceived = 0 Then
+            ClientSocket.Close()
             CallDisconnectedUI()
             CallSeververDisconnected()
         Else
@@ -219,9 +230,15 @@ Public Class Form1
         Dim sendData() As Byte = System.Text.ASCIIEncoding.ASCII.GetBytes(str)
 
         ' Send data to the connected server
-        SyncLock ClientSocket
-            ClientSocket.Send(sendData, sendData.Length, SocketFlags.None)
-        End SyncLock
+        Try
+            SyncLock ClientSocket
+                ClientSocket.Send(sendData, sendData.Length, SocketFlags.None)
+            End SyncLock
+        Catch ex As SocketException
+            ' The connection is gone; show the error and keep the text
+            MessageBox.Show(ex.Message)
+            Exit Sub
+        End Try
 
         ' Clear raises txtSend_TextChanged with empty text, which sends nothing.
         txtSend.Clear()
@@ -364,16 +381,16 @@ Public Class Form1
     End Sub
 
     Private Sub DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort.DataReceived
-        ' DataReceived fires on a serial-port worker thread. Invoke is synchronous, so that thread
-        ' waits until the text is appended.
-        txtSend.Invoke(New myDelegate(AddressOf updateTextBox), New Object() {})
+        ' DataReceived fires on a serial-port worker thread. BeginInvoke does not wait, since Close
+        ' on the UI thread waits for that thread to finish.
+        txtSend.BeginInvoke(New myDelegate(AddressOf updateTextBox), New Object() {})
     End Sub
 
     Public Sub updateTextBox()
         With txtSend
             ' AppendText raises txtSend_TextChanged even though txtSend may be ReadOnly.
-            ' ReadExisting runs on the UI thread because of the Invoke.
-            .AppendText(SerialPort.ReadExisting)
+            ' ReadExisting runs on the UI thread because of the BeginInvoke, maybe after Close.
+            If SerialPort.IsOpen Then .AppendText(SerialPort.ReadExisting)
         End With
     End Sub
 #End Region

@@ -145,7 +145,10 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub RefusedConnectionShowsItsErrorAndStaysDisconnected()
+    Public Sub FailedConnectionsShowTheirErrorAndStayDisconnected()
+        Find(Of TextBox)("txtPort").Text = "abc"
+        ClickAndCloseMessageBox(Find(Of Button)("btnConnect"))
+        AssertEthernetDisconnected()
         Find(Of TextBox)("txtPort").Text = CType(listener.LocalEndpoint, IPEndPoint).Port.ToString()
         listener.Stop()
         ClickAndCloseMessageBox(Find(Of Button)("btnConnect"))
@@ -165,6 +168,18 @@ Public Class Form1Tests
             Assert.Equal("again" & vbCrLf, ReceiveText(server, 7))
             Pump()
             Assert.Equal(0, server.Available)
+            ' A send after the server reset the connection, before the receive callback has seen
+            ' that, shows its error and keeps the text. Holding the socket's lock holds the callback.
+            Dim clientSocket As Socket = form.GetType().GetField("ClientSocket", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form)
+            SyncLock clientSocket
+                server.LingerState = New LingerOption(True, 0)
+                server.Close()
+                Threading.Thread.Sleep(100)
+                txtSend.Text = "kept"
+                ClickAndCloseMessageBox(Find(Of Button)("btnSend"))
+            End SyncLock
+            Assert.Equal("kept", txtSend.Text)
+            WaitFor(Function() Find(Of Label)("Label11").Text = "Not Connected")
         End Using
     End Sub
 
