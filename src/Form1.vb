@@ -146,7 +146,7 @@ Public Class Form1
         If NumberOfBytesReceived = 0 Then
             ClientSocket.Close()
             CallDisconnectedUI()
-            CallSeververDisconnected()
+            CallServerDisconnected()
         Else
             ' Convert the received data into a string
             Dim s As String = System.Text.Encoding.ASCII.GetString(recvBuffer, 0, NumberOfBytesReceived)
@@ -205,7 +205,7 @@ Public Class Form1
 
 #Region "GUI FUNCTIONS"
     '  Server disconnected
-    Private Sub CallSeververDisconnected()
+    Private Sub CallServerDisconnected()
         Dim d As New DisconnectedCallback(AddressOf ServerDisconnected)
         Invoke(d)
     End Sub
