@@ -27,9 +27,9 @@ Public Class Form1
     ''' <summary>
     ''' These change only when a box becomes checked. Unchecking a box keeps the last value.
     ''' </summary>
-    Dim parityValue As Integer 'Parity
-    Dim stopBitsValue As Integer 'Stop Bits
-    Dim handshakeValue As Integer 'Flow Control
+    Dim parityValue As Parity
+    Dim stopBitsValue As StopBits
+    Dim handshakeValue As Handshake
 
 
 #End Region
@@ -262,8 +262,6 @@ Public Class Form1
                     ' Baud.Text and Bits.Text are converted implicitly, so non-numeric text
                     ' throws. That is caught below and shown.
                     .BaudRate = Baud.Text 'set the baud rate to the baud combo box setting
-                    ' The integers match the enum values: Parity 0 None, 1 Odd, 2 Even; StopBits 1
-                    ' One, 2 Two; Handshake 0 None, 2 RequestToSend, which is the Hardware box.
                     .Parity = parityValue 'set the Parity to the parity check box setting
                     .DataBits = Bits.Text 'set the data bits to the data bits combo setting
                     .StopBits = stopBitsValue 'set the stop bits to the stop bits check box setting
@@ -313,7 +311,7 @@ Public Class Form1
         If None.Checked Then
             Odd.Checked = False
             Even.Checked = False
-            parityValue = 0
+            parityValue = Parity.None
         End If
     End Sub
 
@@ -321,7 +319,7 @@ Public Class Form1
         If Odd.Checked Then
             Even.Checked = False
             None.Checked = False
-            parityValue = 1
+            parityValue = Parity.Odd
         End If
     End Sub
 
@@ -329,14 +327,14 @@ Public Class Form1
         If Even.Checked Then
             Odd.Checked = False
             None.Checked = False
-            parityValue = 2
+            parityValue = Parity.Even
         End If
     End Sub
 
     Private Sub Bit1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bit1.CheckedChanged
         If Bit1.Checked = True Then
             Bit2.Checked = False
-            stopBitsValue = 1
+            stopBitsValue = StopBits.One
         End If
 
     End Sub
@@ -344,14 +342,14 @@ Public Class Form1
     Private Sub Bit2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bit2.CheckedChanged
         If Bit2.Checked = True Then
             Bit1.Checked = False
-            stopBitsValue = 2
+            stopBitsValue = StopBits.Two
         End If
     End Sub
 
     Private Sub Flow_Hardware_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Flow_Hardware.CheckedChanged
         If Flow_Hardware.Checked = True Then
             Flow_None.Checked = False
-            handshakeValue = 2
+            handshakeValue = Handshake.RequestToSend
         End If
 
     End Sub
@@ -359,7 +357,7 @@ Public Class Form1
     Private Sub Flow_None_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Flow_None.CheckedChanged
         If Flow_None.Checked = True Then
             Flow_Hardware.Checked = False
-            handshakeValue = 0
+            handshakeValue = Handshake.None
         End If
     End Sub
 
