@@ -223,7 +223,7 @@ Public Class Form1
 
         Dim str As String = txtSend.Text
 
-        ' vbNewLine is CR LF, so "ABC" becomes 5 bytes.
+        ' vbNewLine is CR LF, added only when missing.
         If Not str.EndsWith(vbNewLine) Then str += vbNewLine
 
         ' ASCII encoding sends any non-ASCII character as "?".
@@ -369,8 +369,7 @@ Public Class Form1
         If SerialPort.IsOpen = True Then
             Dim str As String = TextBox1.Text
 
-            ' CR LF is added only when missing, so a received "OK" goes out the serial port as
-            ' "OK" plus CR LF, 4 characters.
+            ' CR LF is added only when missing.
             If Not str.EndsWith(vbNewLine) Then str += vbNewLine
 
             SerialPort.Write(str)
